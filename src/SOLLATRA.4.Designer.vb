@@ -1,0 +1,5 @@
+<System.ComponentModel.ToolboxItem(False)> _
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class SOLLATRA
+    Inherits Microsoft.Office.Tools.Outlook.FormRegionBase
+End Class
