@@ -2,6 +2,7 @@ Option Strict On
 Option Explicit On
 
 
+Namespace My
 
 <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
  Global.System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "16.10.0.0"),  _
@@ -196,3 +197,14 @@ End Sub
         End Get
     End Property
 End Class
+
+<Global.Microsoft.VisualBasic.HideModuleName()> _
+Friend Module MySettingsProperty
+
+    Friend ReadOnly Property Settings() As Global.OutlookAddIn.My.MySettings
+        Get
+            Return Global.OutlookAddIn.My.MySettings.Default
+        End Get
+    End Property
+End Module
+End Namespace

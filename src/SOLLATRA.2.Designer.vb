@@ -1,7 +1,5 @@
 Imports Microsoft.Office.Tools.Outlook
 
-<System.ComponentModel.ToolboxItem(False)> _
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class SOLLATRA
     Inherits Microsoft.Office.Tools.Outlook.FormRegionBase
 

@@ -11,7 +11,6 @@ Imports System.Linq
 Imports System.Text.RegularExpressions
 Imports System.Drawing
 Imports OutlookAddIn.eu.zensatia.webservice01
-<ToolboxItem(False)> _
 Partial Public Class SOLLATRA
     Inherits Microsoft.Office.Tools.Outlook.FormRegionBase
 
@@ -77,7 +76,7 @@ Partial Public Class SOLLATRA
                 If datatype = 1 OrElse datatype = 3 OrElse datatype = 4 Then
                     Try
                         If Val(lopend_docreg_resultarray(4, 7)) = 7 Then
-                            value = validxmlstring(Left(bepaalinhoudstring(lopend_docreg_resultarray(7, 7), lopend_docreg_resultarray, dataarray, d, 3, dataarray(4, d), bepaalnietleeg(7, 2, 3), 7, 3), 200), 1)
+                            value = validxmlstring(Strings.Left(bepaalinhoudstring(lopend_docreg_resultarray(7, 7), lopend_docreg_resultarray, dataarray, d, 3, dataarray(4, d), bepaalnietleeg(7, 2, 3), 7, 3), 200), 1)
                         End If
                     Catch ex As Exception
                     End Try
@@ -89,7 +88,7 @@ Partial Public Class SOLLATRA
                 If datatype = 1 OrElse datatype = 3 OrElse datatype = 4 Then
                     Try
                         If Val(lopend_docreg_resultarray(4, 8)) = 8 Then
-                            value = validxmlstring(Left(bepaalinhoudstring(lopend_docreg_resultarray(7, 8), lopend_docreg_resultarray, dataarray, d, 3, dataarray(4, d), bepaalnietleeg(8, 2, 3), 8, 3), 1000), 1)
+                            value = validxmlstring(Strings.Left(bepaalinhoudstring(lopend_docreg_resultarray(7, 8), lopend_docreg_resultarray, dataarray, d, 3, dataarray(4, d), bepaalnietleeg(8, 2, 3), 8, 3), 1000), 1)
                         End If
                     Catch ex As Exception
                     End Try

@@ -4,7 +4,7 @@ Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Tab
 Imports System.Resources.ResXFileRef
 
 Partial Public Class SOLLATRA
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         'Alles selecteren
 
         Try
@@ -17,7 +17,7 @@ Partial Public Class SOLLATRA
         End Try
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         'Derselecteren
         Try
             ' The row highlight is cleared as well as the column 0 values.
@@ -35,7 +35,7 @@ Partial Public Class SOLLATRA
 
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged
         ' The preview is rebuilt only while regionstatus is 1. At any other value, a change
         ' redraws nothing.
         Select Case regionstatus
@@ -79,7 +79,7 @@ Partial Public Class SOLLATRA
         End Select
         prefills()
     End Function
-    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged
         Select Case regionstatus
             Case 1
                 toonmailbody()
@@ -274,7 +274,7 @@ Partial Public Class SOLLATRA
     End Function
 
 
-    Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton2.CheckedChanged
         toonmailbody()
         enablepreview()
     End Sub

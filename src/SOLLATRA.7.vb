@@ -295,7 +295,7 @@ Partial Public Class SOLLATRA
         Return arr_return
     End Function
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs)
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         ' The form is disabled during the blocking web service call (command 7), so the user
         ' cannot start a second check. It is re-enabled at the end.
         Me.Enabled = False
@@ -318,12 +318,15 @@ Partial Public Class SOLLATRA
         Me.Enabled = True
     End Sub
 
-    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
         toonmailbody()
         enablepreview()
     End Sub
 
-    Private Sub SOLLATRA_GotFocus(sender As Object, e As EventArgs)
+    Private Sub SOLLATRA_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
+        If MrSearch.LoginDialog.DirectiveToClose = True Then
+        End If
+
         Try
             ' Rows are cleared on every focus event, so refilling does not duplicate case types.
             DataGridView2.Rows.Clear()
@@ -410,7 +413,7 @@ Partial Public Class SOLLATRA
         statusregel("Gereed.", 2)
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
         Try
             ' Nothing happens unless the viewer has a document loaded.
             If PdfViewer1.IsDocumentLoaded Then
@@ -444,7 +447,7 @@ Partial Public Class SOLLATRA
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
 
     End Sub
 End Class

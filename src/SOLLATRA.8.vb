@@ -19,12 +19,10 @@ Imports Syncfusion.Licensing
 Imports System.Runtime.InteropServices
 
 
-<System.ComponentModel.ToolboxItem(False)>
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated>
 Partial Public Class SOLLATRA
     Inherits Microsoft.Office.Tools.Outlook.FormRegionBase
 
-    Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem2.Click
         Try
             If PdfViewer1.IsDocumentLoaded Then
                 Call formstatus(0)
@@ -50,12 +48,6 @@ Partial Public Class SOLLATRA
         Catch ex As System.Exception
         End Try
 
-    End Sub
-
-    Private Sub SOLLATRA_Load(sender As Object, e As EventArgs)
-        ' The panel starts hidden. initviewer makes PdfViewer1 visible once the settings are
-        ' applied.
-        Me.Visible = False
     End Sub
 
     Private Function initviewer()
@@ -110,7 +102,7 @@ Partial Public Class SOLLATRA
     End Function
 
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs)
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Call statusregel("Weergave voorbereiden...", 1)
         Call formstatus(0)
         Try
@@ -237,7 +229,7 @@ Partial Public Class SOLLATRA
         Call formstatus(1)
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs)
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         Call statusregel("Weergave voorbereiden...", 1)
         Call formstatus(0)
         Try
@@ -259,7 +251,7 @@ Partial Public Class SOLLATRA
     End Sub
 
 
-    Private Sub DataGridView4_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView4_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView4.CellDoubleClick
         Try
             ' Double-click opens only columns 3, 4 and 6 for editing. Column 0 toggles and
             ' column 7 opens on a single click in DataGridView4_CellClick. A header
@@ -284,41 +276,26 @@ Partial Public Class SOLLATRA
 
     End Sub
 
-    Private Sub SOLLATRA_KeyPress(sender As Object, e As KeyPressEventArgs)
-        Call keyhandler(e.KeyChar, e)
-    End Sub
-
-    Private Sub SOLLATRA_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
-        Select Case e.KeyValue
-            ' Marking Escape as an input key delivers it to this control instead of letting it
-            ' act as the form's cancel key. The KeyPress handler then swallows the Escape
-            ' character.
-            Case Keys.Escape
-                e.IsInputKey = True
-        End Select
-
-    End Sub
-
-    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
         Call keyhandler(e.KeyChar, e)
 
     End Sub
 
-    Private Sub TextBox1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub TextBox1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TextBox1.PreviewKeyDown
         Select Case e.KeyValue
             Case Keys.Escape
                 e.IsInputKey = True
         End Select
     End Sub
 
-    Private Sub TextBox2_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub TextBox2_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TextBox2.PreviewKeyDown
         Select Case e.KeyValue
             Case Keys.Escape
                 e.IsInputKey = True
         End Select
     End Sub
 
-    Private Sub TextBox2_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBox2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox2.KeyPress
         Call keyhandler(e.KeyChar, e)
 
     End Sub
@@ -334,35 +311,35 @@ Partial Public Class SOLLATRA
 
     End Function
 
-    Private Sub ComboBox2_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub ComboBox2_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles ComboBox2.PreviewKeyDown
         Select Case e.KeyValue
             Case Keys.Escape
                 e.IsInputKey = True
         End Select
     End Sub
 
-    Private Sub TextBox3_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub TextBox3_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TextBox3.PreviewKeyDown
         Select Case e.KeyValue
             Case Keys.Escape
                 e.IsInputKey = True
         End Select
     End Sub
 
-    Private Sub TextBox3_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub TextBox3_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox3.KeyPress
         Call keyhandler(e.KeyChar, e)
 
     End Sub
 
-    Private Sub ComboBox2_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub ComboBox2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles ComboBox2.KeyPress
         Call keyhandler(e.KeyChar, e)
 
     End Sub
 
-    Private Sub DataGridView4_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub DataGridView4_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DataGridView4.KeyPress
         Call keyhandler(e.KeyChar, e)
     End Sub
 
-    Private Sub DataGridView4_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub DataGridView4_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles DataGridView4.PreviewKeyDown
         Select Case e.KeyValue
             Case Keys.Escape
                 e.IsInputKey = True
@@ -370,31 +347,31 @@ Partial Public Class SOLLATRA
 
     End Sub
 
-    Private Sub DataGridView1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub DataGridView1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles DataGridView1.PreviewKeyDown
         Select Case e.KeyValue
             Case Keys.Escape
                 e.IsInputKey = True
         End Select
     End Sub
 
-    Private Sub DataGridView1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub DataGridView1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DataGridView1.KeyPress
         Call keyhandler(e.KeyChar, e)
 
     End Sub
 
-    Private Sub PdfViewer1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+    Private Sub PdfViewer1_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles PdfViewer1.PreviewKeyDown
         Select Case e.KeyValue
             Case Keys.Escape
                 e.IsInputKey = True
         End Select
     End Sub
 
-    Private Sub PdfViewer1_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub PdfViewer1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles PdfViewer1.KeyPress
         Call keyhandler(e.KeyChar, e)
 
     End Sub
 
-    Private Sub DataGridView4_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DataGridView4_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView4.CellClick
         Try
             Select Case e.ColumnIndex
                 Case 0
@@ -421,6 +398,68 @@ Partial Public Class SOLLATRA
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Writes a PDF of the body's text: the HTML reduced to its text with HtmlAgilityPack.
+    ''' </summary>
+    Private Function htmltopdf(html, pdffile, mail)
+        Dim document As New HtmlAgilityPack.HtmlDocument
+        document.LoadHtml(html)
+        For Each node In document.DocumentNode.Descendants().ToList()
+            Select Case node.Name
+                Case "script", "style", "head"
+                    node.Remove()
+                Case "br", "p", "div", "tr", "li", "h1", "h2", "h3"
+                    node.ParentNode.InsertAfter(document.CreateTextNode(vbLf), node)
+            End Select
+        Next
+        Dim tekst As String = HtmlAgilityPack.HtmlEntity.DeEntitize(document.DocumentNode.InnerText)
+        Return txttopdf(System.Text.RegularExpressions.Regex.Replace(tekst, "[ \t]*\r?\n\s*\n\s*", vbLf & vbLf).Trim(), pdffile, mail)
+    End Function
+
+    ''' <summary>
+    ''' Writes a PDF of a text, or of rich text (the RTFBody's bytes) reduced to its text.
+    ''' </summary>
+    Private Function txttopdf(tekst, pdffile, mail)
+        If TypeOf tekst Is Byte() Then
+            Using rtf As New RichTextBox
+                rtf.Rtf = System.Text.Encoding.Default.GetString(tekst)
+                tekst = rtf.Text
+            End Using
+        End If
+        SyncfusionLicenseProvider.RegisterLicense(SyncFusionWinKey)
+        Dim document As PdfDocument = New PdfDocument
+        Dim page As PdfPage = document.Pages.Add
+        Dim element As New PdfTextElement(tekst, New PdfStandardFont(PdfFontFamily.Helvetica, 10))
+        element.Draw(page, New RectangleF(New PointF(0, 0), page.GetClientSize))
+        document.Save(pdffile)
+        document.Close(True)
+        Return pdffile
+    End Function
+
+    ''' <summary>
+    ''' Converts a PDF to Word (.docx) with the PDF extractor. Returns its result code, 0 when the
+    ''' file was written.
+    ''' </summary>
+    Private Function pdftodocx(mode, appl_code, pdffile, docxfile)
+        Dim extractor As New SautinSoft.PdfFocus
+        extractor.Serial = PDFextractorkey
+        extractor.OpenPdf(pdffile)
+        pdftodocx = extractor.ToWord(docxfile)
+        extractor.ClosePdf()
+    End Function
+
+    ''' <summary>
+    ''' Converts a PDF to XML with the PDF extractor. Returns its result code, 0 when the file was
+    ''' written.
+    ''' </summary>
+    Private Function pdftoxml(mode, appl_code, pdffile, xmlfile)
+        Dim extractor As New SautinSoft.PdfFocus
+        extractor.Serial = PDFextractorkey
+        extractor.OpenPdf(pdffile)
+        pdftoxml = extractor.ToXml(xmlfile)
+        extractor.ClosePdf()
+    End Function
 
     <FormRegionMessageClass(FormRegionMessageClassAttribute.Note)>
     <FormRegionName("OutlookAddIn.SOLLATRA")>

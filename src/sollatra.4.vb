@@ -19,11 +19,10 @@ Imports System.ComponentModel
 Imports System.Net.Mail
 
 
-<System.ComponentModel.ToolboxItem(false)>
 Partial Public Class SOLLATRA
     Inherits Microsoft.Office.Tools.Outlook.FormRegionBase
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
 
         Dim documentclass As eu.zensatia.webservice01.ws_metareg_docclasses

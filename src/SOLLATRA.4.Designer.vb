@@ -1,5 +1,0 @@
-<System.ComponentModel.ToolboxItem(False)> _
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class SOLLATRA
-    Inherits Microsoft.Office.Tools.Outlook.FormRegionBase
-End Class
