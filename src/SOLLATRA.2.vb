@@ -9,8 +9,6 @@ Imports Syncfusion.Licensing
 
 
 Partial Public Class SOLLATRA
-    Public Property Application As Object
-
     Private Sub FormRegion1_FormRegionShowing(sender As Object, e As EventArgs) Handles Me.FormRegionShowing
 
         ' Kept hidden while controls are set up; shown again only after every step below.
