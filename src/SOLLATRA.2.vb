@@ -254,6 +254,8 @@ Partial Public Class SOLLATRA
 
         End If
 
+        formstatus(1)
+
         ' Runs after the mail evaluation, so a failed web service disables these controls whatever
         ' the steps above set.
         Select Case wsasmxstatus
@@ -273,8 +275,6 @@ Partial Public Class SOLLATRA
         regionstatus = 1
 
         Me.Visible = True
-
-        formstatus(1)
 
     End Sub
 
