@@ -11,6 +11,8 @@ Imports Syncfusion.Licensing
 Partial Public Class SOLLATRA
     Private Sub FormRegion1_FormRegionShowing(sender As Object, e As EventArgs) Handles Me.FormRegionShowing
 
+        leesmailitem()
+
         ' Kept hidden while controls are set up; shown again only after every step below.
         Me.Visible = False
 
@@ -277,5 +279,33 @@ Partial Public Class SOLLATRA
         Me.Visible = True
 
     End Sub
+
+    ''' <summary>
+    ''' The mail variables come from the region's item. Attachment i fills column i-1 of
+    ''' mailbijlagen: (1) file name, (3) size in Kb rounded up, (4) 1 for ticked, 0 for an image
+    ''' below email_graphicfile_minimumsize Kb, (5) the attachment's Index.
+    ''' </summary>
+    Private Function leesmailitem()
+        mailitem = TryCast(Me.OutlookItem, Outlook.MailItem)
+        If mailitem Is Nothing Then Return Nothing
+        mailonderwerp = mailitem.Subject
+        mailauteur = mailitem.SenderName
+        email_afzender_naam = mailitem.SenderName
+        email_afzender_adres = mailitem.SenderEmailAddress
+        email_bericht_datum = CStr(mailitem.ReceivedTime)
+        ReDim mailbijlagen(10, Math.Max(mailitem.Attachments.Count - 1, 0))
+        For Each bijlage As Outlook.Attachment In mailitem.Attachments
+            Dim i As Integer = bijlage.Index - 1
+            mailbijlagen(1, i) = bijlage.FileName
+            mailbijlagen(3, i) = CInt(Math.Ceiling(bijlage.Size / 1024))
+            mailbijlagen(4, i) = 1
+            Select Case UCase(IO.Path.GetExtension(bijlage.FileName))
+                Case ".JPG", ".JPEG", ".BMP", ".PNG", ".TIF", ".TIFF", ".GIF"
+                    If mailbijlagen(3, i) < email_graphicfile_minimumsize Then mailbijlagen(4, i) = 0
+            End Select
+            mailbijlagen(5, i) = bijlage.Index
+        Next
+        Return mailitem
+    End Function
 
 End Class

@@ -17,7 +17,7 @@ Public Module Testdomein
     Function InEigenDomein() As Boolean
         If AppDomain.CurrentDomain.GetData("test") IsNot Nothing Then Return False
         Dim methode = New StackFrame(1).GetMethod()
-        Dim programma = Assembly.GetExecutingAssembly().Location
+        Dim programma = New Uri(Assembly.GetExecutingAssembly().CodeBase).LocalPath
         Dim domein = AppDomain.CreateDomain(methode.Name, Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = programma & ".config"})
         Try
             domein.ExecuteAssembly(programma)
