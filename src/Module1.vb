@@ -237,8 +237,8 @@ Module Module1
     ''' <remarks></remarks>
     Public Function execwebservices(functie, strpar1, strpar2, strpar3, intpar1, intpar2, intpar3, objpar1, objpar2, objpar3, objpar4)
         ' functie selects the call: 1 case details, 2 meta registration, 3 confidentialities, 4
-        ' case types, 5 system registry, 6 registration profile, 8 text matches. 7 and unknown
-        ' values return Nothing. Every failure is swallowed and returns Nothing, so callers test
+        ' case types, 5 system registry, 6 registration profile, 7 document details, 8 text
+        ' matches. Unknown values return Nothing. Every failure is swallowed and returns Nothing, so callers test
         ' for Nothing.
         Dim SOLLATRAWebService01 As eu.zensatia.webservice01.SOLLATRAWebService01 = Nothing
         Try
@@ -296,8 +296,13 @@ Module Module1
                         Exit Function
                     Catch ex As Exception
                     End Try
-                Case 7 'not used
-                    Exit Function
+                Case 7
+                    SOLLATRAWebService01.Url = olwebserviceurl
+                    Try
+                        execwebservices = SOLLATRAWebService01.ws_getdocdetails(wstoken, CType(strpar1, String), curuser)
+                        Exit Function
+                    Catch ex As Exception
+                    End Try
                 Case 8
                     SOLLATRAWebService01.Url = olwebserviceurl
                     Try
