@@ -53,6 +53,8 @@ Namespace Spire.PdfViewer.Forms
         End Sub
 
         Protected Overrides Sub OnContextMenuStripChanged(e As EventArgs)
+            ' Mono's text box has a menu of its own that would show instead.
+            weergave.ContextMenu = Nothing
             weergave.ContextMenuStrip = ContextMenuStrip
             MyBase.OnContextMenuStripChanged(e)
         End Sub
