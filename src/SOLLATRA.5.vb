@@ -79,6 +79,11 @@ Partial Public Class SOLLATRA
         End Select
         prefills()
     End Function
+    Private Sub bodyformaat_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged, RadioButton4.CheckedChanged, RadioButton5.CheckedChanged, RadioButton6.CheckedChanged, RadioButton7.CheckedChanged
+        ' bodysaveformat follows the checked option, by the mapping of FormRegionShowing: format 4
+        ' is RadioButton5 and format 5 RadioButton4.
+        If sender.Checked Then bodysaveformat = Array.IndexOf({RadioButton1, RadioButton2, RadioButton3, RadioButton5, RadioButton4, RadioButton6, RadioButton7}, sender) + 1
+    End Sub
     Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged
         Select Case regionstatus
             Case 1

@@ -246,6 +246,12 @@ Partial Public Class SOLLATRA
                                 Next
                             Case 1
                         End Select
+                        Select Case formaat
+                            Case 6
+                                eml.SaveAs(tempfilenaam, Outlook.OlSaveAsType.olMHTML)
+                            Case Else
+                                eml.SaveAs(tempfilenaam, Outlook.OlSaveAsType.olMSG)
+                        End Select
                         Dim FileInfo_tempfile As New System.IO.FileInfo(tempfilenaam)
                         arr_return(1) = FileInfo_tempfile.Length
                     Catch ex As Exception

@@ -303,10 +303,10 @@ Partial Public Class SOLLATRA
                     object_document_counter = 0
                     metarowcount = 0
                 Case True
-                    ' emailberichtbodytextfile is read only after bodytekst has run for this mail
-                    ' item.
+                    ' The body registered is the file that bodytekst has just written, in the format
+                    ' chosen.
                     object_document_07 = bodytekst(mailitem, tempfiledir, bodysaveformat, 0)
-                    object_documenten(0, 0) = emailberichtbodytextfile
+                    object_documenten(0, 0) = object_document_07(0)
                     object_documenten(1, 0) = 1 ' counter document indien meerdere documenten
                     object_documenten(2, 0) = lopend_docreg_inputarray(3, 3) 'conf level 
                     object_documenten(3, 0) = lopend_docreg_inputarray(3, 4) 'type document
