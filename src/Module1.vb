@@ -238,8 +238,8 @@ Module Module1
     Public Function execwebservices(functie, strpar1, strpar2, strpar3, intpar1, intpar2, intpar3, objpar1, objpar2, objpar3, objpar4)
         ' functie selects the call: 1 case details, 2 meta registration, 3 confidentialities, 4
         ' case types, 5 system registry, 6 registration profile, 7 document details, 8 text
-        ' matches. Unknown values return Nothing. Every failure is swallowed and returns Nothing, so callers test
-        ' for Nothing.
+        ' matches. Unknown values return Nothing. Every failure is swallowed and returns
+        ' Nothing, so callers test for Nothing.
         Dim SOLLATRAWebService01 As eu.zensatia.webservice01.SOLLATRAWebService01 = Nothing
         Try
             SOLLATRAWebService01 = New eu.zensatia.webservice01.SOLLATRAWebService01()

@@ -20,12 +20,9 @@ Namespace Microsoft.Office.Interop.Outlook
 
     Public Enum OlFormRegionMode
         olFormRegionRead = 0
-        olFormRegionCompose = 1
-        olFormRegionPreview = 2
     End Enum
 
     Public Enum OlFormRegionSize
-        olFormRegionTypeSeparate = 0
         olFormRegionTypeAdjoining = 1
     End Enum
 
@@ -83,7 +80,7 @@ Namespace Microsoft.Office.Interop.Outlook
         ''' <summary>
         ''' olTXT writes the body text; the other types write the message as it was loaded.
         ''' </summary>
-        Public Sub SaveAs(path As String, Optional type As OlSaveAsType = OlSaveAsType.olMSG)
+        Public Sub SaveAs(path As String, type As OlSaveAsType)
             If type = OlSaveAsType.olTXT Then
                 File.WriteAllText(path, Body)
             Else

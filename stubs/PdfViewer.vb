@@ -3,7 +3,6 @@
 ' page, so that a person sees what was loaded; SaveToFile writes the loaded document.
 Namespace Spire.PdfViewer.Forms.PdfViewerMode
     Public Enum PdfViewerMode
-        PdfViewerMode = 0
         XfaForms = 1
     End Enum
 End Namespace

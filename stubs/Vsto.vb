@@ -8,11 +8,9 @@ Namespace Microsoft.Office.Tools.Outlook
 
     Public Enum FormRegionKindConstants
         WindowsForms = 0
-        Ofs = 1
     End Enum
 
     Public Enum FormRegionType
-        Separate = 0
         Adjoining = 1
     End Enum
 
