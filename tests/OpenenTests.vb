@@ -73,7 +73,7 @@ Public Class OpenenTests
     Public Sub Escape_wordt_in_de_velden_ingeslikt()
         If InEigenDomein() Then Return
         Using r As New Regio
-            Dim veld = r.Sollatra.TextBox1
+            Dim veld As Control = r.Sollatra.TextBox1
             Dim toets = Function(teken As Char)
                             Dim e As New KeyPressEventArgs(teken)
                             GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(veld, {e})
@@ -81,6 +81,12 @@ Public Class OpenenTests
                         End Function
             Assert.True(toets(ChrW(Keys.Escape)))
             Assert.False(toets("a"c))
+            veld = r.Sollatra
+            Assert.True(r.Host.Mail.UnRead)
+            Assert.False(toets("a"c))
+            Assert.False(r.Host.Mail.UnRead)
+            Assert.True(toets(ChrW(Keys.Escape)))
+            veld = r.Sollatra.TextBox1
             Dim voor As New PreviewKeyDownEventArgs(Keys.Escape)
             GetType(Control).GetMethod("OnPreviewKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(veld, {voor})
             Assert.True(voor.IsInputKey)

@@ -40,6 +40,9 @@ Public Class WeergaveTests
             Assert.Equal(tempfiledir & "\EMAILBODYTEXT.PDF", r.Sollatra.PdfViewer1.FileName)
             Assert.Contains("Hierbij stuur ik de aanvullende stukken", r.Sollatra.PdfViewer1.Text)
             Assert.DoesNotContain("font-family", r.Sollatra.PdfViewer1.Text)
+            File.Delete(r.Sollatra.PdfViewer1.FileName)
+            r.Sollatra.CheckBox2.Checked = True
+            Assert.True(File.Exists(r.Sollatra.PdfViewer1.FileName))
         End Using
     End Sub
 
