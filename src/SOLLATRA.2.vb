@@ -107,6 +107,8 @@ Partial Public Class SOLLATRA
                 PictureBox1.Image = My.Resources.greencheck_20x20
         End Select
 
+        formstatus(1)
+
         If Not mailitem Is Nothing Then
 
             ' Mailbody status
@@ -255,8 +257,6 @@ Partial Public Class SOLLATRA
             Button2.Enabled = False
 
         End If
-
-        formstatus(1)
 
         ' Runs after the mail evaluation, so a failed web service disables these controls whatever
         ' the steps above set.

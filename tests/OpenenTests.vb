@@ -17,6 +17,7 @@ Public Class OpenenTests
             Assert.Equal(r.Host.Mail.Attachments.Cast(Of Microsoft.Office.Interop.Outlook.Attachment)().Select(Function(b) Math.Ceiling(b.Size / 1024) & "Kb"), rijen.Select(Function(rij) CStr(rij.Cells(2).Value)))
             Assert.Equal({1, 1, 1, 0}, rijen.Select(Function(rij) CInt(rij.Cells(0).Value)))
             Assert.Equal("Jan de Vries", s.TextBox4.Text)
+            Assert.False(s.Button2.Enabled)
             Assert.Equal({"Openbaar", "Intern", "Vertrouwelijk"}, CType(s.ComboBox1.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(rij) CStr(rij("naam"))))
             Assert.Equal("2", s.ComboBox1.SelectedValue)
             Assert.Empty(r.Meldingen)

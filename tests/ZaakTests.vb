@@ -42,6 +42,7 @@ Public Class ZaakTests
     Public Sub Bij_koppelmode_1_blijft_registreren_mogelijk_zonder_zaak()
         If InEigenDomein() Then Return
         Using r As New Regio("411=1")
+            Assert.True(r.Sollatra.Button2.Enabled)
             Ophalen(r, "Z-1999-999")
             Assert.Equal(Color.Red, r.Sollatra.Button1.BackColor)
             Assert.True(r.Sollatra.Button2.Enabled)
@@ -53,7 +54,6 @@ Public Class ZaakTests
         If InEigenDomein() Then Return
         Using r As New Regio
             Dim s = r.Sollatra
-            Ophalen(r, "Z-1999-999")
             Assert.True(s.Button5.Enabled)
             s.TextBox3.Text = "D-2001"
             s.Button5.PerformClick()
