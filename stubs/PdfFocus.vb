@@ -14,12 +14,6 @@ Namespace SautinSoft
 
         Public Property Serial As String
 
-        Public ReadOnly Property PageCount As Integer
-            Get
-                Return paginas.Count
-            End Get
-        End Property
-
         Public Sub OpenPdf(path As String)
             paginas = PdfText.Paginas(File.ReadAllBytes(path))
         End Sub

@@ -14,11 +14,8 @@ Imports UglyToad.PdfPig.Writer
 
 Namespace Syncfusion.Licensing
     Public NotInheritable Class SyncfusionLicenseProvider
-        Friend Shared Property Gelicentieerd As Boolean
-
         ''' <summary>No key is valid in the stand-in: the copy stays unlicensed.</summary>
         Public Shared Sub RegisterLicense(licenseKey As String)
-            Gelicentieerd = False
         End Sub
     End Class
 End Namespace
@@ -35,7 +32,7 @@ Namespace Syncfusion.Pdf
             If Pages.Lijst.Count = 0 Then Pages.Add()
             For Each pagina In Pages.Lijst
                 Dim uit = builder.AddPage(UglyToad.PdfPig.Content.PageSize.A4)
-                If pagina Is Pages.Lijst(0) AndAlso Not Licensing.SyncfusionLicenseProvider.Gelicentieerd Then
+                If pagina Is Pages.Lijst(0) Then
                     uit.AddText("Made without a valid licence key: unlicensed copy of the PDF library.", 8, New PdfPoint(Marge, Hoogte - 20), font)
                 End If
                 For Each regel In pagina.Graphics.Regels
