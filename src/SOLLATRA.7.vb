@@ -372,9 +372,10 @@ Partial Public Class SOLLATRA
                         Case "411"
                             koppelmode = Val(a_register.ws_systemregistry_value)
                         Case "410"
-                            ' Key 410 drives both bodysaveformat and bodysavemode.
-                            bodysaveformat = Val(a_register.ws_systemregistry_value)
+                            ' Key 410 drives bodysavemode, and bodysaveformat where it fixes the
+                            ' format; with 0 the format stays as the checked option set it.
                             bodysavemode = Val(a_register.ws_systemregistry_value)
+                            If bodysavemode <> 0 Then bodysaveformat = bodysavemode
                         Case "409"
                             toevoegenaanbestaanddocument = Val(a_register.ws_systemregistry_value)
                         Case "408"

@@ -80,12 +80,11 @@ Public Class WeergaveTests
             r.Sollatra.Button1.PerformClick()
             r.Sollatra.Button4.PerformClick()
             r.Sollatra.CheckBox1.Checked = True
-            r.Sollatra.RadioButton3.PerformClick()
             r.Sollatra.Button2.PerformClick()
             r.Sollatra.RadioButton5.PerformClick()
             r.Sollatra.Button2.PerformClick()
             Assert.Equal({"Registratie voltooid.", "Registratie voltooid."}, r.Meldingen)
-            Assert.Contains("Hierbij stuur ik de aanvullende stukken", File.ReadAllText(Path.Combine(r.Registratie(1), "EMAILBODYTEXT.TXT")))
+            Assert.Equal(r.Host.Mail.HTMLBody, File.ReadAllText(Path.Combine(r.Registratie(1), "EMAILBODYTEXT.HTML")))
             Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.eml")), File.ReadAllBytes(Path.Combine(r.Registratie(2), "EMAILBODYTEXT.EML")))
         End Using
     End Sub
