@@ -356,6 +356,7 @@ Partial Class SOLLATRA
         Me.Column12.FalseValue = 0
         Me.Column12.TrueValue = 1
         Me.Column12.Width = 30
+        Me.Column12.ReadOnly = True
         Me.Column8.ReadOnly = True
         Me.Column9.ReadOnly = True
         Me.Column7.ReadOnly = True
