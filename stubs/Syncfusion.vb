@@ -181,7 +181,7 @@ Namespace Syncfusion.DocIO.DLS
 
         Public Sub New(path As String)
             If UCase(IO.Path.GetExtension(path)) = ".DOCX" Then
-                Using document = WordprocessingDocument.Open(File.OpenRead(path), False)
+                Using document = WordprocessingDocument.Open(path, False)
                     Tekst = String.Join(vbLf, document.MainDocumentPart.Document.Body.Descendants(Of Paragraph)().Select(Function(p) p.InnerText))
                 End Using
             Else

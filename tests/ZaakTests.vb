@@ -102,6 +102,8 @@ Public Class ZaakTests
         Using r As New Regio
             Ophalen(r, "Z-2026-001")
             r.Sollatra.TextBox1.Text = "Aanvullende stukken"
+            r.Sollatra.DataGridView4.CurrentCell = r.Sollatra.DataGridView4.Rows(1).Cells(1)
+            r.Sollatra.Button6.PerformClick()
             r.Sollatra.Button2.PerformClick()
             Assert.Equal({"Registratie voltooid."}, r.Meldingen)
             Dim map = r.Registratie(1)
