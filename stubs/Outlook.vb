@@ -43,7 +43,8 @@ Namespace Microsoft.Office.Interop.Outlook
 
         ''' <summary>
         ''' Reads a mail from an .eml file: an HTML part gives olFormatHTML, a text/rtf part
-        ''' olFormatRichText, text alone olFormatPlain.
+        ''' olFormatRichText (its Body, without a text part, the rich text's text), text alone
+        ''' olFormatPlain.
         ''' </summary>
         Public Sub New(emlbestand As String)
             bericht = File.ReadAllBytes(emlbestand)
@@ -65,7 +66,9 @@ Namespace Microsoft.Office.Interop.Outlook
                 Dim bytes As New MemoryStream
                 rtf.Content.DecodeTo(bytes)
                 RTFBody = bytes.ToArray()
-                Body = If(mime.TextBody, "")
+                Using tekst As New RichTextBox With {.Rtf = System.Text.Encoding.Default.GetString(RTFBody)}
+                    Body = If(mime.TextBody, tekst.Text)
+                End Using
             Else
                 BodyFormat = OlBodyFormat.olFormatPlain
                 Body = If(mime.TextBody, "")

@@ -17,9 +17,9 @@ Public Class Regio
 
     ''' <summary>
     ''' sleutels: registry keys that differ from the stand-in's data file, as "411=1"; Nothing when
-    ''' no service runs.
+    ''' no service runs. mail: the mail file that the region opens on.
     ''' </summary>
-    Public Sub New(Optional sleutels As String = "")
+    Public Sub New(Optional sleutels As String = "", Optional mail As String = "sample.eml")
         If sleutels IsNot Nothing Then
             Dim data = XDocument.Load(Path.Combine(Map, "data.xml"))
             For Each paar In sleutels.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
@@ -37,7 +37,7 @@ Public Class Regio
                 End Try
             Next
         End If
-        Host = New OutlookHost.OutlookHost(Path.Combine(Map, "sample.eml"))
+        Host = New OutlookHost.OutlookHost(Path.Combine(Map, mail))
     End Sub
 
     Public ReadOnly Property Sollatra As SOLLATRA

@@ -89,4 +89,19 @@ Public Class WeergaveTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub De_tekst_van_een_rtf_mail_registreren()
+        If InEigenDomein() Then Return
+        Using r As New Regio(mail:="rtf.eml")
+            r.Sollatra.Button1.PerformClick()
+            r.Sollatra.CheckBox1.Checked = True
+            r.Sollatra.Button2.PerformClick()
+            r.Sollatra.RadioButton3.PerformClick()
+            r.Sollatra.Button2.PerformClick()
+            Assert.Equal({"Registratie voltooid.", "Registratie voltooid."}, r.Meldingen)
+            Assert.Contains("Dit is een vet RTF bericht", File.ReadAllText(Path.Combine(r.Registratie(1), "EMAILBODYTEXT.RTF")))
+            Assert.Contains("Dit is een vet RTF bericht", File.ReadAllText(Path.Combine(r.Registratie(2), "EMAILBODYTEXT.TXT")))
+        End Using
+    End Sub
+
 End Class
