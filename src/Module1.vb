@@ -258,7 +258,7 @@ Module Module1
                     Catch
                     End Try
                 Case 2
-                    SOLLATRAWebService01.Url = "http://localhost:61990/SOLLATRAWebService01.asmx"
+                    SOLLATRAWebService01.Url = olwebserviceurl
                     ' Case 2 reads profielobject, which inittabellen loads through system registry
                     ' key 304. If it is still Nothing, the outer Catch turns the error into
                     ' Nothing.
