@@ -470,8 +470,9 @@ Partial Public Class SOLLATRA
                 ReDim Preserve documenten(i)
                 Dim document As New eu.zensatia.webservice01.ws_metareg_documents_content
 
-                ' If saving the attachment throws, documenten(i) stays Nothing and the remaining
-                ' documents are still processed.
+                ' If saving the attachment throws, documenten(i) stays Nothing, the remaining
+                ' documents are still processed and flag_document keeps the registration from
+                ' being sent.
                 Try
 
                     For attachmentindex As Integer = 1 To mailitem.Attachments.Count
@@ -503,6 +504,7 @@ Partial Public Class SOLLATRA
                     documenten(i) = document
 
                 Catch ex As System.Exception
+                    flag_document = False
 
                 End Try
 
@@ -517,8 +519,9 @@ Partial Public Class SOLLATRA
 
                 Dim result As Integer
 
-                ' A result of 1 is treated as success and any other value as failure.
-                result = execwebservices(2, "", "", "", 0, 0, 0, metatags, kenmerken, documenten, documentclass)
+                ' A result of 1 is treated as success and any other value as failure. A document
+                ' that could not be saved leaves result at 0.
+                If flag_document Then result = execwebservices(2, "", "", "", 0, 0, 0, metatags, kenmerken, documenten, documentclass)
 
                 statusregel("Gereed.", 2)
                 formstatus(1)

@@ -113,9 +113,12 @@ Public Class ZaakTests
             Assert.Equal("Aanvullende stukken", r.Veld(map, 7))
             Assert.Equal("2", r.Veld(map, 3))
             Assert.Equal("Jan de Vries", r.Veld(map, 22))
+            Using slot As New FileStream(Path.Combine(exportfiledir, "aanvraag.docx"), FileMode.Open, FileAccess.Read, FileShare.None)
+                r.Sollatra.Button2.PerformClick()
+            End Using
             olwebserviceurl = "http://localhost:61991/SOLLATRAWebService01.asmx"
             r.Sollatra.Button2.PerformClick()
-            Assert.Equal({"Registratie voltooid.", "Registratie mislukt!"}, r.Meldingen)
+            Assert.Equal({"Registratie voltooid.", "Registratie mislukt!", "Registratie mislukt!"}, r.Meldingen)
             Assert.False(Directory.Exists(r.Registratie(2)))
         End Using
     End Sub
