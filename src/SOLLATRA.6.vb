@@ -442,24 +442,24 @@ Partial Public Class SOLLATRA
                             lopend_docreg_kenmerken_array(6, oplsupptst) = j
 
                             ' Rows 0 to 5, 7, 10 and 11 of the extra attribute column all start
-                            ' from the same value.
-                            lopend_docreg_kenmerken_array(0, oplsupptst) = lopend_docreg_inputarray(13, j)
-                            lopend_docreg_kenmerken_array(4, oplsupptst) = lopend_docreg_inputarray(13, j)
+                            ' from the same value, content 34 of the field row.
+                            lopend_docreg_kenmerken_array(0, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(4, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
-                            lopend_docreg_kenmerken_array(3, oplsupptst) = lopend_docreg_inputarray(13, j)
-                            lopend_docreg_kenmerken_array(2, oplsupptst) = lopend_docreg_inputarray(13, j)
-                            lopend_docreg_kenmerken_array(1, oplsupptst) = lopend_docreg_inputarray(13, j)
-                            lopend_docreg_kenmerken_array(5, oplsupptst) = lopend_docreg_inputarray(13, j)
+                            lopend_docreg_kenmerken_array(3, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(2, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(1, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(5, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
-                            lopend_docreg_kenmerken_array(7, oplsupptst) = lopend_docreg_inputarray(13, j)
+                            lopend_docreg_kenmerken_array(7, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
-                            lopend_docreg_kenmerken_array(10, oplsupptst) = lopend_docreg_inputarray(13, j)
-                            lopend_docreg_kenmerken_array(11, oplsupptst) = lopend_docreg_inputarray(13, j)
+                            lopend_docreg_kenmerken_array(10, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(11, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
                             ' Only when that value is 1 and row 3 is set does row 8 copy row 3.
                             ' Otherwise row 8 keeps whatever the ReDim or an earlier load left
                             ' there.
-                            Select Case lopend_docreg_inputarray(13, j)
+                            Select Case profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
                                 Case 1
                                     If lopend_docreg_kenmerken_array(3, oplsupptst) IsNot Nothing Then
                                         lopend_docreg_kenmerken_array(8, oplsupptst) = lopend_docreg_kenmerken_array(3, oplsupptst)
