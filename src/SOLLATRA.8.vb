@@ -93,8 +93,8 @@ Partial Public Class SOLLATRA
         End Select
         ' These lines run after the flag checks for all settings, so the context menu starts
         ' hidden and disabled whatever position 1 says.
-        Me.PdfViewer1.ContextMenuStrip.Visible = False
-        Me.PdfViewer1.ContextMenuStrip.Enabled = False
+        Me.ContextMenuStrip1.Visible = False
+        Me.ContextMenuStrip1.Enabled = False
 
         PdfViewer1.SetViewerMode(Spire.PdfViewer.Forms.PdfViewerMode.PdfViewerMode.XfaForms)
         Me.PdfViewer1.Enabled = True
@@ -111,8 +111,8 @@ Partial Public Class SOLLATRA
                 MsgBox("Geen bijlage geselecteerd!", vbExclamation, "Foutbericht")
             Else
 
-                Me.PdfViewer1.ContextMenuStrip.Visible = False
-                Me.PdfViewer1.ContextMenuStrip.Enabled = True
+                Me.ContextMenuStrip1.Visible = False
+                Me.ContextMenuStrip1.Enabled = True
                 Me.PdfViewer1.MultiPagesThreshold = 8
 
                 Me.PdfViewer1.Visible = True
@@ -237,8 +237,8 @@ Partial Public Class SOLLATRA
             ' toonmailbody returns an indexable value whose element 0 is the path of a file
             ' the viewer can load. BodyHTML is late-bound.
             BodyHTML = toonmailbody()
-            Me.PdfViewer1.ContextMenuStrip.Visible = False
-            Me.PdfViewer1.ContextMenuStrip.Enabled = False
+            Me.ContextMenuStrip1.Visible = False
+            Me.ContextMenuStrip1.Enabled = False
             Me.PdfViewer1.LoadFromFile(BodyHTML(0))
             Me.PdfViewer1.SetViewerMode(Spire.PdfViewer.Forms.PdfViewerMode.PdfViewerMode.XfaForms)
             Call Me.PdfViewer1.Show()

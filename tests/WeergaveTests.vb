@@ -30,6 +30,11 @@ Public Class WeergaveTests
             End Using
             Assert.Empty(r.Meldingen)
         End Using
+        Using r As New Regio("412=0111111111")
+            Tonen(r, 0)
+            Assert.Equal(exportfiledir & "\bouwtekening.pdf", r.Sollatra.PdfViewer1.FileName)
+            Assert.Empty(r.Meldingen)
+        End Using
     End Sub
 
     <Fact>
