@@ -156,9 +156,9 @@ Partial Public Class SOLLATRA
                                 arr_return(0) = tempfilenaam
                                 Call wisfile(tempfilenaam)
                                 Application.DoEvents()
-                                ' This branch converts the plain Body, entity-decoded and with
-                                ' line breaks removed. Case 7 passes HTMLBody instead.
-                                Dim htmlstring = HttpUtility.HtmlDecode(emlbodytekst)
+                                ' This branch converts HTMLBody, entity-decoded and with line
+                                ' breaks removed; the HTML's own tags break the lines.
+                                Dim htmlstring = HttpUtility.HtmlDecode(emlbodyhtmltext)
                                 Dim str As String = htmlstring
                                 Dim writestr As String = str.Replace(Environment.NewLine, "")
                                 Call htmltopdf(writestr, tempfilenaam, eml)

@@ -88,7 +88,12 @@ Public Class WeergaveTests
             r.Sollatra.Button2.PerformClick()
             r.Sollatra.RadioButton5.PerformClick()
             r.Sollatra.Button2.PerformClick()
-            Assert.Equal({"Registratie voltooid.", "Registratie voltooid."}, r.Meldingen)
+            r.Sollatra.RadioButton2.PerformClick()
+            r.Sollatra.Button2.PerformClick()
+            Assert.Equal({"Registratie voltooid.", "Registratie voltooid.", "Registratie voltooid."}, r.Meldingen)
+            Using pdf = UglyToad.PdfPig.PdfDocument.Open(Path.Combine(r.Registratie(3), "EMAILBODYTEXT.PDF"))
+                Assert.Contains("Hierbij", pdf.GetPage(1).GetWords().Select(Function(w) w.Text))
+            End Using
             Assert.Equal(r.Host.Mail.HTMLBody, File.ReadAllText(Path.Combine(r.Registratie(1), "EMAILBODYTEXT.HTML")))
             Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.eml")), File.ReadAllBytes(Path.Combine(r.Registratie(2), "EMAILBODYTEXT.EML")))
         End Using
