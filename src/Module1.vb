@@ -793,6 +793,7 @@ exitfunction:
                             Case "-"
                                 datum1aangepast = datum1.AddDays(0 - rekenwaarde)
                             Case Else
+                                datum1aangepast = datum1
                         End Select
                         ' The shifted date is turned into text by the current culture, not by
                         ' default_date_format.
