@@ -427,7 +427,9 @@ Partial Public Class SOLLATRA
 
             Dim j As Integer
 
-            For j = 1 To UBound(lopend_docreg_kenmerken_array, 2)
+            ' Column 0 holds the first extra attribute once a negative field row filled it (its row
+            ' 6 negative); without attributes it stays empty and is not sent.
+            For j = If(lopend_docreg_kenmerken_array(6, 0) < 0, 0, 1) To UBound(lopend_docreg_kenmerken_array, 2)
 
                 ReDim Preserve kenmerken(j)
 

@@ -113,6 +113,7 @@ Public Class ZaakTests
             Assert.Equal("Aanvullende stukken", r.Veld(map, 7))
             Assert.Equal("2", r.Veld(map, 3))
             Assert.Equal("Jan de Vries", r.Veld(map, 22))
+            Assert.Equal("1", XElement.Load(Path.Combine(map, "record.xml")).Descendants().Single(Function(e) e.Name.LocalName = "ws_metareg_element_code").Value)
             Using slot As New FileStream(Path.Combine(exportfiledir, "aanvraag.docx"), FileMode.Open, FileAccess.Read, FileShare.None)
                 r.Sollatra.Button2.PerformClick()
             End Using
