@@ -105,8 +105,8 @@ Partial Public Class SOLLATRA
                 RadioButton3.Checked = False
                 RadioButton4.Enabled = True
                 RadioButton4.Checked = False
-                Radiobutton5.Enabled = True
-                Radiobutton5.Checked = False
+                RadioButton5.Enabled = True
+                RadioButton5.Checked = False
                 RadioButton6.Enabled = True
                 RadioButton6.Checked = False
                 RadioButton7.Enabled = True
@@ -114,10 +114,10 @@ Partial Public Class SOLLATRA
                 Select Case mailitem.BodyFormat
                     Case Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatHTML
                         bodysaveformat = 1
-                        RadioButton1.checked = True
+                        RadioButton1.Checked = True
                     Case Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatPlain
                         bodysaveformat = 3
-                        Radiobutton3.Checked = True
+                        RadioButton3.Checked = True
                     Case Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatRichText
                         bodysaveformat = 2
                         RadioButton2.Checked = True
@@ -260,9 +260,9 @@ Partial Public Class SOLLATRA
         ' This counts highlighted rows, not the column 0 values that Button3 and Button4 set.
         ' Ticking a cell alone does not enable the preview.
         If DataGridView4.SelectedRows.Count >= 1 Or CheckBox1.Checked Then
-            Button6.enabled = True
+            Button6.Enabled = True
         Else
-            Button6.enabled = False
+            Button6.Enabled = False
         End If
 
     End Function
