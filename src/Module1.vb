@@ -327,7 +327,6 @@ Module Module1
     Function validxmlstring(xmlstring As String, mode As Integer)
         Dim temp1 = ""
         Dim temp2 = Nothing
-        Dim temp3 = Nothing
         Try
             Select Case mode
                 Case 0
@@ -438,11 +437,11 @@ Module Module1
     Public Function bepaalinhoudstring(inputformule As String, regvelden As Object, docobject As Object, docindex As Integer, toepassing As Integer, defaultwaarde As Object, nietleeg As Integer, veldkenmerk As Integer, appl_code As Integer)
         Dim binhoudsstring As String = ""
         '----------------------------------------------------------------------------------------------------'
-        Dim curchar1 = 1 : Dim curchar1begin = 1 : Dim curchar1end = 1 : Dim curchar1len = 0
+        Dim curchar1 = 1 : Dim curchar1begin = 1 : Dim curchar1end = 1
         Dim curchar2 = 0 : Dim curchar3 = 0
-        Dim cur_instance = 0 : Dim next_instance = 0
+        Dim cur_instance = 0
         Dim temp5 As String = ""
-        Dim ltemp1 As String = "" : Dim ltemp2 As String = ""
+        Dim ltemp1 As String = ""
         Dim ltemp1len = 0
         Dim allowedown As Boolean = True
         '----------------------------------------------------------------------------------------------------'

@@ -101,8 +101,6 @@ Partial Public Class SOLLATRA
     ''' </summary>
     Private Function bodytekst(a_message, f_filedir, formaat, bijlagen)
         Dim arr_return(1) As Object
-        Dim checkstring As String = ""
-        Dim reduction As Integer
         Dim bijlagencount As Integer = 0
         Dim indexcnt
         Dim tempfilenaam As String = ""

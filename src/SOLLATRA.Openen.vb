@@ -16,10 +16,7 @@ Partial Public Class SOLLATRA
         ' Kept hidden while controls are set up; shown again only after every step below.
         Me.Visible = False
 
-        Dim dgvrowcount As Integer = 0
         Dim i As Integer = 0
-
-        Dim mailtekst As String
 
         SyncfusionLicenseProvider.RegisterLicense(SyncFusionWinKey)
 

@@ -8,11 +8,9 @@ Partial Public Class SOLLATRA
     ''' result is not allowed.
     ''' </summary>
     Function initdocregprofiel(profielcode As Integer, Optional leegtoegestaan As Integer = 0)
-        Dim i As Integer = 0
         Dim j As Integer = 0
         Dim k As Integer = 0
         Dim welgeladen As Boolean = True
-        Dim regopsteltype As Integer = -1
         Dim oplsupptst As String = ""
         Dim regfieldrowhulp As Integer = 0
 
