@@ -251,7 +251,7 @@ Module Module1
                 Case 1
                     SOLLATRAWebService01.Url = olwebserviceurl
                     Try
-                        execwebservices = SOLLATRAWebService01.ws_getcasedetails(wstoken, CType(strpar1, String), CType(intpar1, Integer), curuser)
+                        execwebservices = SOLLATRAWebService01.ws_getcasedetails(wstoken, strpar1, intpar1, curuser)
                         ' Exit Function keeps the result. Without it, the Return Nothing at the
                         ' end would replace it.
                         Exit Function
@@ -278,7 +278,7 @@ Module Module1
                 Case 4
                     SOLLATRAWebService01.Url = olwebserviceurl
                     Try
-                        execwebservices = SOLLATRAWebService01.ws_getcasetypes(wstoken, CType(intpar1, Integer), CType(intpar2, Integer))
+                        execwebservices = SOLLATRAWebService01.ws_getcasetypes(wstoken, intpar1, intpar2)
                         Exit Function
                     Catch ex As Exception
                     End Try
@@ -299,7 +299,7 @@ Module Module1
                 Case 7
                     SOLLATRAWebService01.Url = olwebserviceurl
                     Try
-                        execwebservices = SOLLATRAWebService01.ws_getdocdetails(wstoken, CType(strpar1, String), curuser)
+                        execwebservices = SOLLATRAWebService01.ws_getdocdetails(wstoken, strpar1, curuser)
                         Exit Function
                     Catch ex As Exception
                     End Try
@@ -352,13 +352,13 @@ Module Module1
                     ' codes 11 and 12 stay in the result.
                     For k = 1 To 31
                         If k < 10 Or k > 13 Then
-                            temp2 = Replace(xmlstring, CType(Chr(k), String), "", 1, -1, CompareMethod.Text) : xmlstring = temp2
+                            temp2 = Replace(xmlstring, Chr(k), "", 1, -1, CompareMethod.Text) : xmlstring = temp2
                         End If
                     Next
                     ' Characters 126 to 255, as Chr maps them in the system ANSI code page, become
                     ' "-" using a case-sensitive compare.
                     For k = 126 To 255
-                        temp2 = Replace(xmlstring, CType(Chr(k), String), "-", 1, -1, CompareMethod.Binary) : xmlstring = temp2
+                        temp2 = Replace(xmlstring, Chr(k), "-", 1, -1, CompareMethod.Binary) : xmlstring = temp2
                     Next
                     ' Spaces and "&" become "-" and punctuation is dropped. Example: "Re: offer
                     ' (v2)" becomes "Re-offer-v2".
@@ -396,7 +396,7 @@ Module Module1
                     ' codes 11 and 12 remain.
                     For k = 1 To 31
                         If k < 10 Or k > 13 Then
-                            temp2 = Replace(xmlstring, CType(Chr(k), String), "", 1, -1, CompareMethod.Text) : xmlstring = temp2
+                            temp2 = Replace(xmlstring, Chr(k), "", 1, -1, CompareMethod.Text) : xmlstring = temp2
                         End If
                     Next
                     temp2 = Replace(xmlstring, """", "", 1, -1, CompareMethod.Text) : xmlstring = temp2 'removes " 34 ;

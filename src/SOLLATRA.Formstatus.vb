@@ -48,7 +48,7 @@ Partial Public Class SOLLATRA
     Private Function mailsavecheck()
         ' Val gives 0 for text with no leading number, so a non-numeric standaardprofiel becomes
         ' profile 0.
-        initdocregprofiel(CInt(Val(standaardprofiel)), 0)
+        initdocregprofiel(Val(standaardprofiel), 0)
         ' In mode 0, saving is allowed only when the case is valid. In mode 1, saving is always
         ' allowed and DataGridView2 is enabled. Any other koppelmode value leaves Button2 and
         ' DataGridView2 as they were.

@@ -289,7 +289,7 @@ Partial Public Class SOLLATRA
         mailauteur = mailitem.SenderName
         email_afzender_naam = mailitem.SenderName
         email_afzender_adres = mailitem.SenderEmailAddress
-        email_bericht_datum = CStr(mailitem.ReceivedTime)
+        email_bericht_datum = mailitem.ReceivedTime
         ReDim mailbijlagen(10, Math.Max(mailitem.Attachments.Count - 1, 0))
         For Each bijlage As Outlook.Attachment In mailitem.Attachments
             Dim i As Integer = bijlage.Index - 1

@@ -113,24 +113,24 @@ Partial Public Class SOLLATRA
                         lopend_docreg_inputarray(3, j) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(9).ws_regprofile_field_value
 
                         Select Case j
-                            ' Fields 1 and 2 take CStr(nu(4)) for every mode from 1 to 4. Fields
+                            ' Fields 1 and 2 take nu(4) for every mode from 1 to 4. Fields
                             ' 18 and 28 take it only for modes 1 to 3.
                             Case 1
                                 'koppelveld 1
                                 Select Case lopend_docreg_inputarray(4, j)
                                     Case 1, 2, 3
-                                        lopend_docreg_inputarray(3, j) = CStr(nu(4))  'NOW aan koppelveld meegeven
+                                        lopend_docreg_inputarray(3, j) = nu(4)  'NOW aan koppelveld meegeven
                                     Case 4
-                                        lopend_docreg_inputarray(3, j) = CStr(nu(4))
+                                        lopend_docreg_inputarray(3, j) = nu(4)
                                 End Select
 
                             Case 2
                                 'koppelveld 2
                                 Select Case lopend_docreg_inputarray(4, j)
                                     Case 1, 2, 3
-                                        lopend_docreg_inputarray(3, j) = CStr(nu(4))  'NOW aan koppelveld meegeven
+                                        lopend_docreg_inputarray(3, j) = nu(4)  'NOW aan koppelveld meegeven
                                     Case 4
-                                        lopend_docreg_inputarray(3, j) = CStr(nu(4))
+                                        lopend_docreg_inputarray(3, j) = nu(4)
                                 End Select
                             Case 3
                                 Select Case lopend_docreg_inputarray(4, j)
@@ -259,7 +259,7 @@ Partial Public Class SOLLATRA
 
                                 Select Case lopend_docreg_inputarray(4, j)
                                     Case 1, 2, 3
-                                        lopend_docreg_inputarray(3, j) = CStr(nu(4))
+                                        lopend_docreg_inputarray(3, j) = nu(4)
                                     Case 4
 
                                 End Select
@@ -355,7 +355,7 @@ Partial Public Class SOLLATRA
 
                                 Select Case lopend_docreg_inputarray(4, j)
                                     Case 1, 2, 3
-                                        lopend_docreg_inputarray(3, j) = CStr(nu(4))
+                                        lopend_docreg_inputarray(3, j) = nu(4)
                                     Case 4
 
                                 End Select
