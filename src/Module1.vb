@@ -407,8 +407,8 @@ Module Module1
                     temp2 = Replace(xmlstring, "<", " ", 1, -1, CompareMethod.Text) : xmlstring = temp2 'replaces less-than 60 (part of html/xml tags) by a space ;
                     temp2 = Replace(xmlstring, ">", " ", 1, -1, CompareMethod.Text) : xmlstring = temp2 'replaces bigger-than 62 (part of html/xml tags) by a space ;
                     temp2 = Replace(xmlstring, "&", "_", 1, -1, CompareMethod.Text) : xmlstring = temp2 'replaces & 38 by _ ;
-                    temp2 = Replace(xmlstring, Chr(10), "", 1, -1, CompareMethod.Text) : xmlstring = temp2 'linefeed character ;
-                    temp2 = Replace(xmlstring, Chr(13), "", 1, -1, CompareMethod.Text) : xmlstring = temp2 'carriage return ;
+                    temp2 = Replace(xmlstring, vbLf, "", 1, -1, CompareMethod.Text) : xmlstring = temp2 'linefeed character ;
+                    temp2 = Replace(xmlstring, vbCr, "", 1, -1, CompareMethod.Text) : xmlstring = temp2 'carriage return ;
             End Select
 
             ' For a mode other than 0 or 1, temp2 is still Nothing, so Nothing is returned. An
