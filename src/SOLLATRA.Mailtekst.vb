@@ -156,9 +156,8 @@ Partial Public Class SOLLATRA
                                 Application.DoEvents()
                                 ' This branch converts HTMLBody, entity-decoded and with line
                                 ' breaks removed; the HTML's own tags break the lines.
-                                Dim htmlstring = HttpUtility.HtmlDecode(emlbodyhtmltext)
-                                Dim str As String = htmlstring
-                                Dim writestr As String = str.Replace(Environment.NewLine, "")
+                                Dim htmlstring As String = HttpUtility.HtmlDecode(emlbodyhtmltext)
+                                Dim writestr As String = htmlstring.Replace(Environment.NewLine, "")
                                 Call htmltopdf(writestr, tempfilenaam, eml)
                                 emailberichtbodytextfile = tempfilenaam
                             Case Outlook.OlBodyFormat.olFormatPlain
@@ -166,33 +165,31 @@ Partial Public Class SOLLATRA
                                 arr_return(0) = tempfilenaam
                                 Call wisfile(tempfilenaam)
                                 Application.DoEvents()
-                                Dim a = emlbodytekst
                                 ' Backslashes must be escaped before braces. Otherwise the escapes
                                 ' added for braces would be doubled. For example, a{b} becomes
                                 ' a\{b\}.
-                                Dim b = a.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
-                                Dim c As String
-                                c = "{\rtf1\ansi{\fonttbl\f0\fswiss Helvetica;}\f0\pard "
+                                Dim rtftekst = emlbodytekst.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+                                Dim rtfdocument As String
+                                rtfdocument = "{\rtf1\ansi{\fonttbl\f0\fswiss Helvetica;}\f0\pard "
                                 ' Each line break becomes an RTF paragraph break. For example, "x"
                                 ' + NewLine + "y" becomes "x \par y".
-                                c += (b.Replace(Environment.NewLine, " \par ")) & " }"
+                                rtfdocument += (rtftekst.Replace(Environment.NewLine, " \par ")) & " }"
                                 Dim file As System.IO.StreamWriter
                                 file = System.IO.File.CreateText(tempfilenaam)
-                                file.WriteLine(c)
+                                file.WriteLine(rtfdocument)
                                 file.Close()
                             Case Outlook.OlBodyFormat.olFormatRichText
                                 tempfilenaam = f_filedir + "\" + "EMAILBODYTEXT.RTF"
                                 arr_return(0) = tempfilenaam
                                 Call wisfile(tempfilenaam)
                                 Application.DoEvents()
-                                Dim a = emlbodytekst
-                                Dim b = a.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
-                                Dim c As String
-                                c = "{\rtf1\ansi{\fonttbl\f0\fswiss Helvetica;}\f0\pard "
-                                c += (b.Replace(Environment.NewLine, " \par ")) & " }"
+                                Dim rtftekst = emlbodytekst.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+                                Dim rtfdocument As String
+                                rtfdocument = "{\rtf1\ansi{\fonttbl\f0\fswiss Helvetica;}\f0\pard "
+                                rtfdocument += (rtftekst.Replace(Environment.NewLine, " \par ")) & " }"
                                 Dim file As System.IO.StreamWriter
                                 file = System.IO.File.CreateText(tempfilenaam)
-                                file.WriteLine(c)
+                                file.WriteLine(rtfdocument)
                                 file.Close()
                         End Select
                         Dim FileInfo_tempfile As New System.IO.FileInfo(tempfilenaam)
@@ -428,11 +425,10 @@ Partial Public Class SOLLATRA
                 statusregel("Documentconversie...", 1)
                 ' tempfiledir is emptied before every conversion.
                 leegmap(tempfiledir)
-                Dim inputfile = PdfViewer1.FileName
-                Dim pdffile As String = inputfile
+                Dim pdffile As String = PdfViewer1.FileName
                 ' The Word file takes the PDF's base name in exportfiledir. For example, a.pdf
                 ' becomes exportfiledir\a.DOCX.
-                Dim wordfile As String = exportfiledir + "\" + IO.Path.GetFileNameWithoutExtension(inputfile) + ".DOCX"
+                Dim wordfile As String = exportfiledir + "\" + IO.Path.GetFileNameWithoutExtension(pdffile) + ".DOCX"
                 Try
                     ' Any existing export with the same name is deleted first.
                     Call wisfile(wordfile)

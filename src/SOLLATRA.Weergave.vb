@@ -27,18 +27,17 @@ Partial Public Class SOLLATRA
             If PdfViewer1.IsDocumentLoaded Then
                 Call formstatus(0)
                 Call statusregel("Documentconversie...", 1)
-                ' xmlfile is the viewer's own file path. SaveToFile writes the loaded document
+                ' pdfdoc is the viewer's own file path. SaveToFile writes the loaded document
                 ' back over that file before pdftoxml reads it.
                 Dim pdfdoc As String = PdfViewer1.FileName
-                Dim xmlfile As String = pdfdoc
                 Dim xmldoc As String = exportfiledir & "\" & Path.GetFileNameWithoutExtension(pdfdoc) & ".XML"
                 ' The inner Catch swallows conversion errors without a message. Execution
                 ' still reaches the "Gereed." status and formstatus(1), so the form is
                 ' re-enabled either way.
                 Try
                     wisfile(exportfiledir)
-                    PdfViewer1.SaveToFile(xmlfile)
-                    pdftoxml(1, 1, xmlfile, xmldoc)
+                    PdfViewer1.SaveToFile(pdfdoc)
+                    pdftoxml(1, 1, pdfdoc, xmldoc)
                     MsgBox("Document opgeslagen in:" & vbCrLf & xmldoc, vbInformation, "Conversie voltooid")
                 Catch ex As System.Exception
                 End Try
