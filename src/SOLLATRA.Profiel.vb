@@ -11,7 +11,7 @@ Partial Public Class SOLLATRA
         Dim j As Integer = 0
         Dim k As Integer = 0
         Dim welgeladen As Boolean = True
-        Dim oplsupptst As String = ""
+        Dim kenmerkkolom As String = ""
         Dim regfieldrowhulp As Integer = 0
 
 
@@ -411,19 +411,19 @@ Partial Public Class SOLLATRA
                     Else
 
                         If j < 0 Then
-                            oplsupptst = UBound(lopend_docreg_kenmerken_array, 2)
+                            kenmerkkolom = UBound(lopend_docreg_kenmerken_array, 2)
 
                             ' When the table has a single column, that column is reused only while
                             ' its row 6 is still 0 or more. Stored field numbers are negative, so
                             ' a negative row 6 means the slot is taken and a new column is
                             ' appended.
-                            If oplsupptst = 0 Then
+                            If kenmerkkolom = 0 Then
                                 If lopend_docreg_kenmerken_array(6, 0) >= 0 Then
-                                    oplsupptst = 0
+                                    kenmerkkolom = 0
                                 Else
 
                                     ReDim Preserve lopend_docreg_kenmerken_array(17, UBound(lopend_docreg_kenmerken_array, 2) + 1)
-                                    oplsupptst = UBound(lopend_docreg_kenmerken_array, 2)
+                                    kenmerkkolom = UBound(lopend_docreg_kenmerken_array, 2)
 
                                 End If
                             Else
@@ -432,35 +432,35 @@ Partial Public Class SOLLATRA
                                 ' Preserve may only grow the last dimension, so the attributes are
                                 ' laid out in columns.
                                 ReDim Preserve lopend_docreg_kenmerken_array(17, UBound(lopend_docreg_kenmerken_array, 2) + 1)
-                                oplsupptst = UBound(lopend_docreg_kenmerken_array, 2)
+                                kenmerkkolom = UBound(lopend_docreg_kenmerken_array, 2)
                             End If
 
                             ' Row 6 keeps the negative field number, which marks the column as
                             ' used for the check above.
-                            lopend_docreg_kenmerken_array(6, oplsupptst) = j
+                            lopend_docreg_kenmerken_array(6, kenmerkkolom) = j
 
                             ' Rows 0 to 5, 7, 10 and 11 of the extra attribute column all start
                             ' from the same value, content 34 of the field row.
-                            lopend_docreg_kenmerken_array(0, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
-                            lopend_docreg_kenmerken_array(4, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(0, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(4, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
-                            lopend_docreg_kenmerken_array(3, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
-                            lopend_docreg_kenmerken_array(2, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
-                            lopend_docreg_kenmerken_array(1, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
-                            lopend_docreg_kenmerken_array(5, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(3, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(2, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(1, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(5, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
-                            lopend_docreg_kenmerken_array(7, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(7, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
-                            lopend_docreg_kenmerken_array(10, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
-                            lopend_docreg_kenmerken_array(11, oplsupptst) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(10, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
+                            lopend_docreg_kenmerken_array(11, kenmerkkolom) = profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
 
                             ' Only when that value is 1 and row 3 is set does row 8 copy row 3.
                             ' Otherwise row 8 keeps whatever the ReDim or an earlier load left
                             ' there.
                             Select Case profielobject.ws_profile_fieldrows(k).ws_regprofile_field_contents(34).ws_regprofile_field_value
                                 Case 1
-                                    If lopend_docreg_kenmerken_array(3, oplsupptst) IsNot Nothing Then
-                                        lopend_docreg_kenmerken_array(8, oplsupptst) = lopend_docreg_kenmerken_array(3, oplsupptst)
+                                    If lopend_docreg_kenmerken_array(3, kenmerkkolom) IsNot Nothing Then
+                                        lopend_docreg_kenmerken_array(8, kenmerkkolom) = lopend_docreg_kenmerken_array(3, kenmerkkolom)
                                     End If
 
                             End Select
