@@ -295,18 +295,17 @@ Partial Public Class SOLLATRA
 
             Dim object_document_counter As Integer = 0
 
-            Dim object_document_01_retained As Boolean = CheckBox1.Checked
-            Dim object_document_07 As Object
+            Dim bodybestand As Object
 
-            Select Case object_document_01_retained
+            Select Case CheckBox1.Checked
                 Case False
                     object_document_counter = 0
                     metarowcount = 0
                 Case True
                     ' The body registered is the file that bodytekst has just written, in the format
                     ' chosen.
-                    object_document_07 = bodytekst(mailitem, tempfiledir, bodysaveformat, 0)
-                    object_documenten(0, 0) = object_document_07(0)
+                    bodybestand = bodytekst(mailitem, tempfiledir, bodysaveformat, 0)
+                    object_documenten(0, 0) = bodybestand(0)
                     object_documenten(1, 0) = 1 ' counter document indien meerdere documenten
                     object_documenten(2, 0) = lopend_docreg_inputarray(3, 3) 'conf level 
                     object_documenten(3, 0) = lopend_docreg_inputarray(3, 4) 'type document

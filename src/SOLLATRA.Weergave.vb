@@ -232,13 +232,13 @@ Partial Public Class SOLLATRA
         Call statusregel("Weergave voorbereiden...", 1)
         Call formstatus(0)
         Try
-            Dim BodyHTML
+            Dim bodybestand
             ' toonmailbody returns an indexable value whose element 0 is the path of a file
-            ' the viewer can load. BodyHTML is late-bound.
-            BodyHTML = toonmailbody()
+            ' the viewer can load. bodybestand is late-bound.
+            bodybestand = toonmailbody()
             Me.ContextMenuStrip1.Visible = False
             Me.ContextMenuStrip1.Enabled = False
-            Me.PdfViewer1.LoadFromFile(BodyHTML(0))
+            Me.PdfViewer1.LoadFromFile(bodybestand(0))
             Me.PdfViewer1.SetViewerMode(Spire.PdfViewer.Forms.PdfViewerMode.PdfViewerMode.XfaForms)
             Call Me.PdfViewer1.Show()
             Me.PdfViewer1.SetViewerMode(Spire.PdfViewer.Forms.PdfViewerMode.PdfViewerMode.XfaForms)
