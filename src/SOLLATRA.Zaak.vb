@@ -107,22 +107,20 @@ Partial Public Class SOLLATRA
     Private Function zaaknummers()
 
         Try
-            Dim mailobject As Outlook.MailItem
             ' This starts with one slot. When the subject has no match, d stays 0 and the first
             ' body match fills slot 0.
             Dim zaaknummersarray(0)
             Dim d As Integer = 0
             Dim startindex As Integer
-            mailobject = mailitem
 
-            Dim regKod As New Regex(tzaaknummerformaat, RegexOptions.IgnoreCase)
+            Dim zaaknummerpatroon As New Regex(tzaaknummerformaat, RegexOptions.IgnoreCase)
             Dim MatchResult As Match
 
             ' Mode 1 searches the subject only. Mode 2 searches the subject and then the body. Any
             ' other mode leaves one empty entry.
             Select Case casematchingmode
                 Case 1, 2
-                    MatchResult = regKod.Match(mailonderwerp, 0)
+                    MatchResult = zaaknummerpatroon.Match(mailonderwerp, 0)
                     If MatchResult.Success Then
                         zaaknummersarray(0) = MatchResult.Value
                         d = 1
@@ -133,13 +131,13 @@ Partial Public Class SOLLATRA
             Select Case casematchingmode
                 Case 2
                     Dim mailbody As String
-                    mailbody = mailobject.Body.ToString()
+                    mailbody = mailitem.Body.ToString()
                     startindex = 0
 
                     ' The body is scanned only when the pattern has at least three characters.
                     If Len(tzaaknummerformaat) >= 3 Then
                         Do
-                            MatchResult = regKod.Match(mailbody, startindex)
+                            MatchResult = zaaknummerpatroon.Match(mailbody, startindex)
 
                             If MatchResult.Success Then
                                 ReDim Preserve zaaknummersarray(d)
